@@ -1,0 +1,2 @@
+<%@ Control Inherits="UserControl_Footer" %>
+<div id="footer" class="footer">Inventory dashboard</div>
