@@ -9,8 +9,8 @@ mkdir -p "$RUN"
 for pid in "$RUN"/*.pid; do [ -f "$pid" ] && kill "$(cat "$pid")" 2>/dev/null; rm -f "$pid"; done
 [ "$1" = stop ] && exit 0
 
-if ! command -v fastcgi-mono-server4 >/dev/null || ! command -v nginx >/dev/null || ! command -v mysqld >/dev/null || ! command -v mcs >/dev/null; then
-    apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y mono-devel mono-fastcgi-server4 nginx mariadb-server
+if ! command -v fastcgi-mono-server4 >/dev/null || ! command -v nginx >/dev/null || ! command -v mysqld >/dev/null || ! command -v mcs >/dev/null || ! command -v curl >/dev/null; then
+    apt-get update && DEBIAN_FRONTEND=noninteractive apt-get install -y mono-devel mono-fastcgi-server4 nginx mariadb-server curl
 fi
 service mariadb start
 mysql -uroot < src/App_Data/schema.sql
@@ -41,5 +41,5 @@ http {
 CONF
 nginx -c "$RUN/nginx.conf" > "$RUN/nginx.out" 2>&1 &
 echo $! > "$RUN/nginx.pid"
-for i in $(seq 60); do curl -s -o /dev/null "http://127.0.0.1:$PORT/login.aspx" && break; sleep 1; done
+for i in $(seq 60); do curl -sf -o /dev/null "http://127.0.0.1:$PORT/login.aspx" && break; sleep 1; done
 echo "Serving http://127.0.0.1:$PORT/ (sign in: login.aspx?user=name)"
