@@ -1,4 +1,4 @@
-<%@ Page Inherits="_Default" %>
+<%@ Page Inherits="_Default" AutoEventWireup="false" %>
 <%@ Register Src="UserControl/Menu.ascx" TagName="Menu" TagPrefix="uc" %>
 <%@ Register Src="UserControl/Footer.ascx" TagName="Footer" TagPrefix="uc" %>
 <!DOCTYPE html>

@@ -310,7 +310,7 @@ Partial Class _Default
                     End Select
 
                     sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).DocumentDate.ToString("dd/MM/yyyy", InvC) & "</td>")
-                    sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).DocumentNote & "</td>")
+                    sb.Append("<td>" & Server.HtmlEncode(AlertDocument(i).AlertDocumentList(k).DocumentNote) & "</td>")
                     sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).VendorName & "</td>")
                     sb.Append("</tr>")
 
@@ -423,7 +423,7 @@ Partial Class _Default
                     sb.Append("<td><a " & SetURLOtherInventory(AlertDocument(i).DocumentTypeID, AlertDocument(i).AlertDocumentList(k).DocumentID, AlertDocument(i).AlertDocumentList(k).ShopID, AlertDocument(i).AlertDocumentList(k).DocumentStatus, AlertDocument(i).AlertDocumentList(k).ToInventoryID, AlertDocument(i).AlertDocumentList(k).FromInventoryID) & ">" & AlertDocument(i).AlertDocumentList(k).DocumentNumber.ToString & "</a></td>")
                     sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).FromInventoryName.ToString & "</td>")
                     sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).DocumentDate.ToString("dd/MM/yyyy", InvC) & "</td>")
-                    sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).DocumentNote & "</td>")
+                    sb.Append("<td>" & Server.HtmlEncode(AlertDocument(i).AlertDocumentList(k).DocumentNote) & "</td>")
                     sb.Append("</tr>")
 
                 Next
@@ -597,9 +597,12 @@ Partial Class _Default
             Case 1000
                 strDefaultOtherInventory = " href=""Inventory/ReceiveFromTransfer.aspx?Action=4&DocumentTypeID=1001&RequestDocumentTypeID=1002&TranferDocumentTypeID=1000" & pms_url & strURL & """"
             Case Else
-                strDefaultOtherInventory = "#"
+                strDefaultOtherInventory = " href=""#"""
         End Select
         Return strDefaultOtherInventory
     End Function
 
+    Protected Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Unload
+        objCnn.Close()
+    End Sub
 End Class

@@ -43,6 +43,11 @@ Public Class DashboardTests
                           ">เลขที่เอกสาร<", ">สาขาผู้ส่งของ<", ">วันที่ทำเอกสาร<", ">รับสินค้า<", ">รับของ</a>", ">หมายเหตุ<", ">จากสาขา<", ">ถึงสาขา<", ">ผู้จำหน่าย<", "ใบโอนสินค้า"}
             Assert.Contains(expected, thai)
         Next
+        'each request gives its connection back: the site keeps one pooled connection, the tests another
+        For n = 1 To 10
+            Page()
+        Next
+        Assert.InRange(CInt(Sql("SELECT COUNT(*) FROM information_schema.processlist WHERE user = 'inventory'")), 1, 3)
     End Sub
 
     <Fact>
@@ -86,7 +91,7 @@ Public Class DashboardTests
         Assert.Contains("<span>Purchase Order (2)</span>", panel)
         Assert.Contains("<span>Transfer (2)</span>", panel)
         Assert.Contains("<span>Receive From Transfer (1)</span>", panel)
-        Assert.Contains("href=""Inventory/PurchaseDocument.aspx?Action=2&LangID=1&StaffID=2&StaffRoleID=2&InvenID=1&DocumentID=1&DocumentShopID=1"">PO-1001</a></td><td>Head Office</td><td>01/12/2026</td><td>Weekly stock</td><td>Fresh Foods Co.</td>", panel)
+        Assert.Contains("href=""Inventory/PurchaseDocument.aspx?Action=2&LangID=1&StaffID=2&StaffRoleID=2&InvenID=1&DocumentID=1&DocumentShopID=1"">PO-1001</a></td><td>Head Office</td><td>01/12/2026</td><td>Weekly stock &amp; milk</td><td>Fresh Foods Co.</td>", panel)
         Assert.Contains("href=""Inventory/PurchaseDocument_New.aspx?Action=2&LangID=1&StaffID=2&StaffRoleID=2&InvenID=1&DocumentID=2&DocumentShopID=1"">PO-1002", panel)
         Assert.Contains("href=""Inventory/TransferDocument.aspx?Action=2&DocumentTypeID=3&RequestDocumentTypeID=17&LangID=1&StaffID=2&StaffRoleID=2&InvenID=1&DocumentID=3&DocumentShopID=1"">TR-2001</a></td><td>Branch North</td>", panel)
         'a transfer in a packing batch opens its batch

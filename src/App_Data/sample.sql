@@ -30,7 +30,7 @@ INSERT INTO transfergroup VALUES (1, 17, 3, 25, 1), (2, 1002, 1000, 1001, 2);
 INSERT INTO documentbatch VALUES (1, 1, 0);
 -- (documentid, shopid, type, number, date, note, status, toinventoryid, vendorid, documentheader, refdocumentid, refshopid, batchid, batchshopid, currentaccessstaffid)
 INSERT INTO document VALUES
-(1, 1, 1, 'PO-1001', '2026-12-01', 'Weekly stock', 1, 0, 1, 0, 0, 0, 0, 0, 0),
+(1, 1, 1, 'PO-1001', '2026-12-01', 'Weekly stock & milk', 1, 0, 1, 0, 0, 0, 0, 0, 0),
 (2, 1, 1, 'PO-1002', '2026-12-02', 'New format', 1, 0, 2, 1, 0, 0, 0, 0, 0),
 (3, 1, 3, 'TR-2001', '2026-12-03', 'To north', 1, 2, 0, 0, 0, 0, 0, 0, 0),
 (4, 1, 3, 'TR-2002', '2026-12-03', 'Packed', 1, 3, 0, 0, 0, 0, 1, 1, 0),
