@@ -256,7 +256,7 @@ Partial Class _Default
 
                 sb.Append("<div class=""panel"">")
                 sb.Append("<h3 id=""" & AlertDocument(i).DocumentTypeID & """ class=""title jpane-toggler"">")
-                sb.Append("<span>" & AlertDocument(i).DocumentTypeName.ToString & " (" & AlertDocument(i).AlertDocumentList.Count & ")</span></h3>")
+                sb.Append("<span>" & AlertDocument(i).DocumentTypeName & " (" & AlertDocument(i).AlertDocumentList.Count & ")</span></h3>")
                 sb.Append("<div class=""jpane-slider"">")
                 sb.Append("<table class=""adminlist"">")
                 sb.Append("<thead>")
@@ -301,7 +301,7 @@ Partial Class _Default
 
                     sb.Append("<tr>")
                     sb.Append("<td style=""text-align:center;"">" & (k + 1) & ".</td>")
-                    sb.Append("<td><a " & strPopup & " href=""" & SetURLNotApprove(AlertDocument(i).DocumentTypeID, AlertDocument(i).AlertDocumentList(k).DocumentID, AlertDocument(i).AlertDocumentList(k).ShopID, AlertDocument(i).AlertDocumentList(k).DocumentBatchID, AlertDocument(i).AlertDocumentList(k).DocumentBatchShopID) & """>" & AlertDocument(i).AlertDocumentList(k).DocumentNumber.ToString & "</a></td>")
+                    sb.Append("<td><a " & strPopup & " href=""" & SetURLNotApprove(AlertDocument(i).DocumentTypeID, AlertDocument(i).AlertDocumentList(k).DocumentID, AlertDocument(i).AlertDocumentList(k).ShopID, AlertDocument(i).AlertDocumentList(k).DocumentBatchID, AlertDocument(i).AlertDocumentList(k).DocumentBatchShopID) & """>" & AlertDocument(i).AlertDocumentList(k).DocumentNumber & "</a></td>")
                     Select Case AlertDocument(i).DocumentTypeID
                         Case 3, 46 'If Checking transfer,tranfercost The ToInventoryName will be shown
                             sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).ToInventoryName & "</td>")
@@ -336,7 +336,7 @@ Partial Class _Default
             For i = 0 To AlertDocument.Count - 1
                 sb.Append("<div class=""panel"">")
                 sb.Append("<h3 id=""" & AlertDocument(i).DocumentTypeID & """ class=""title jpane-toggler"">")
-                sb.Append("<span>" & AlertDocument(i).DocumentTypeName.ToString & " (" & AlertDocument(i).AlertDocumentList.Count & ")</span></h3>")
+                sb.Append("<span>" & AlertDocument(i).DocumentTypeName & " (" & AlertDocument(i).AlertDocumentList.Count & ")</span></h3>")
                 sb.Append("<div class=""jpane-slider"">")
                 sb.Append("<table class=""adminlist"">")
                 sb.Append("<thead>")
@@ -365,7 +365,7 @@ Partial Class _Default
                 For k = 0 To AlertDocument(i).AlertDocumentList.Count - 1
                     sb.Append("<tr>")
                     sb.Append("<td style=""text-align:center;"">" & (k + 1) & ".</td>")
-                    sb.Append("<td><a href=""" & SetURLNotApprove(AlertDocument(i).DocumentTypeID, AlertDocument(i).AlertDocumentList(k).DocumentID, AlertDocument(i).AlertDocumentList(k).ShopID, AlertDocument(i).AlertDocumentList(k).DocumentBatchID, AlertDocument(i).AlertDocumentList(k).DocumentBatchShopID) & """>" & AlertDocument(i).AlertDocumentList(k).DocumentNumber.ToString & "</a></td>")
+                    sb.Append("<td><a href=""" & SetURLNotApprove(AlertDocument(i).DocumentTypeID, AlertDocument(i).AlertDocumentList(k).DocumentID, AlertDocument(i).AlertDocumentList(k).ShopID, AlertDocument(i).AlertDocumentList(k).DocumentBatchID, AlertDocument(i).AlertDocumentList(k).DocumentBatchShopID) & """>" & AlertDocument(i).AlertDocumentList(k).DocumentNumber & "</a></td>")
                     sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).FromInventoryName & "</td>")
                     sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).DocumentDate.ToString("dd/MM/yyyy", InvC) & "</td>")
                     sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).VendorName & "</td>")
@@ -394,7 +394,7 @@ Partial Class _Default
             For i = 0 To AlertDocument.Count - 1
                 sb.Append("<div class=""panel"">")
                 sb.Append("<h3 id=""" & AlertDocument(i).DocumentTypeID & """ class=""title jpane-toggler"">")
-                sb.Append("<span>" & AlertDocument(i).DocumentTypeName.ToString & " (" & AlertDocument(i).AlertDocumentList.Count & ")</span></h3>")
+                sb.Append("<span>" & AlertDocument(i).DocumentTypeName & " (" & AlertDocument(i).AlertDocumentList.Count & ")</span></h3>")
                 sb.Append("<div class=""jpane-slider"">")
                 sb.Append("<table class=""adminlist"">")
                 sb.Append("<thead>")
@@ -420,8 +420,8 @@ Partial Class _Default
                 For k = 0 To AlertDocument(i).AlertDocumentList.Count - 1
                     sb.Append("<tr>")
                     sb.Append("<td style=""text-align:center;"">" & (k + 1) & ".</td>")
-                    sb.Append("<td><a " & SetURLOtherInventory(AlertDocument(i).DocumentTypeID, AlertDocument(i).AlertDocumentList(k).DocumentID, AlertDocument(i).AlertDocumentList(k).ShopID, AlertDocument(i).AlertDocumentList(k).DocumentStatus, AlertDocument(i).AlertDocumentList(k).ToInventoryID, AlertDocument(i).AlertDocumentList(k).FromInventoryID) & ">" & AlertDocument(i).AlertDocumentList(k).DocumentNumber.ToString & "</a></td>")
-                    sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).FromInventoryName.ToString & "</td>")
+                    sb.Append("<td><a " & SetURLOtherInventory(AlertDocument(i).DocumentTypeID, AlertDocument(i).AlertDocumentList(k).DocumentID, AlertDocument(i).AlertDocumentList(k).ShopID, AlertDocument(i).AlertDocumentList(k).DocumentStatus, AlertDocument(i).AlertDocumentList(k).ToInventoryID, AlertDocument(i).AlertDocumentList(k).FromInventoryID) & ">" & AlertDocument(i).AlertDocumentList(k).DocumentNumber & "</a></td>")
+                    sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).FromInventoryName & "</td>")
                     sb.Append("<td>" & AlertDocument(i).AlertDocumentList(k).DocumentDate.ToString("dd/MM/yyyy", InvC) & "</td>")
                     sb.Append("<td>" & Server.HtmlEncode(AlertDocument(i).AlertDocumentList(k).DocumentNote) & "</td>")
                     sb.Append("</tr>")
