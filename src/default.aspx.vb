@@ -51,7 +51,7 @@ Partial Class _Default
             Dim InventoryList As New List(Of Shop_Data)
             Shops.InventoryDefault(objDB, objCnn, staffRoleID, InventoryList, strTagSearchInventoryHasTagID)
 
-            Dim PermissionListFile = New List(Of PermissionGroup_Data)
+            Dim PermissionListFile As List(Of PermissionGroup_Data)
             docData = New DocumentTypeFromTransferGroup_Data
             objInv = New POSInventoryPOROModule.POSInventoryPOROModule(objDB, objCnn, staffID, InvId, langID)
             ReceiveSetting = Shops.GetPropertyValue(objDB, objCnn)
@@ -244,7 +244,7 @@ Partial Class _Default
 
     Sub SearchNotApproveDocument(ByVal inventoryId As Integer)
         Dim strPurchaseSearchNumber As String = ""
-        Dim AlertDocument As New List(Of GroupOfAlertDocumentFromOtherInventory_Data)
+        Dim AlertDocument As List(Of GroupOfAlertDocumentFromOtherInventory_Data)
         AlertDocument = objInv.ListAlertNotApproveDocument(inventoryId)
         Dim i As Integer = 1
         Dim txtBGColor As String = ""
@@ -325,7 +325,7 @@ Partial Class _Default
     End Sub
     Sub SearchNotRecievePODocument(ByVal inventoryId As Integer)
         Dim strPurchaseSearchNumber As String = ""
-        Dim AlertDocument As New List(Of GroupOfAlertDocumentFromOtherInventory_Data)
+        Dim AlertDocument As List(Of GroupOfAlertDocumentFromOtherInventory_Data)
         AlertDocument = objInv.ListAlertNotReceivePODocument(inventoryId)
         Dim i As Integer = 1
         Dim txtBGColor As String = ""
@@ -383,7 +383,7 @@ Partial Class _Default
     End Sub
     Sub SearchDocumentFromOtherInventory(ByVal inventoryId As Integer)
         Dim strPurchaseSearchNumber As String = ""
-        Dim AlertDocument As New List(Of GroupOfAlertDocumentFromOtherInventory_Data)
+        Dim AlertDocument As List(Of GroupOfAlertDocumentFromOtherInventory_Data)
         AlertDocument = objInv.ListAlertDocumentFromOtherInventory(inventoryId)
         Dim i As Integer = 0
         Dim txtBGColor As String = ""
@@ -473,7 +473,7 @@ Partial Class _Default
         Else
             strURL = "&DocumentID=" & documentBatchID & "&DocumentShopID=" & documentBatchShopID
         End If
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim documentheader As Integer = 0
         Select Case documentTypeID
             Case 1 'Purchase Document Ex.1=PP, 0 = Old PO
@@ -573,7 +573,7 @@ Partial Class _Default
     Function SetURLOtherInventory(ByVal documentTypeID As Integer, ByVal documentID As Integer, ByVal documentShopID As Integer, ByVal status As Integer, ByVal invID As Integer, ByVal refDocumentShopID As Integer) As String
         Dim strDefaultOtherInventory As String
         Dim strURL As String = "&DocumentID=" & documentID & "&DocumentShopID=" & documentShopID & "&DocumentStatus=" & status & "&InvID=" & invID & "&RefDocumentShopID=" & refDocumentShopID
-        Dim dt As New DataTable
+        Dim dt As DataTable
         Dim documentheader As Integer = 0
         Select Case documentTypeID
             Case 1 'Purchase Document Ex.1=PP, 0 = Old PO
