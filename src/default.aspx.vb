@@ -19,7 +19,6 @@ Partial Class _Default
     Dim staffRoleID As Integer = 2
     Dim ListLangData As New List(Of Language_Data)
     Dim pms_url As String = ""
-    Dim docData As DocumentTypeFromTransferGroup_Data
     Dim objInv As POSInventoryPOROModule.POSInventoryPOROModule
     Dim ReceiveSetting As New PropertyValue_Data
 
@@ -52,7 +51,6 @@ Partial Class _Default
             Shops.InventoryDefault(objDB, objCnn, staffRoleID, InventoryList, strTagSearchInventoryHasTagID)
 
             Dim PermissionListFile As List(Of PermissionGroup_Data)
-            docData = New DocumentTypeFromTransferGroup_Data
             objInv = New POSInventoryPOROModule.POSInventoryPOROModule(objDB, objCnn, staffID, InvId, langID)
             ReceiveSetting = Shops.GetPropertyValue(objDB, objCnn)
             Shops.ClearCurrentStaffAccessDocument(objDB, objCnn, staffID)
@@ -69,8 +67,6 @@ Partial Class _Default
             SetLanguage()
 
             If Not Me.Page.IsPostBack Then
-                Dim strUrlParam As String = ""
-                Dim phd As String = ""
                 Dim strPermissionItemText As String = ""
 
                 Dim j As Integer = 0
@@ -81,7 +77,6 @@ Partial Class _Default
                 '==============================
 
                 Dim i3 As Integer = 0
-                Dim urlBatch As String = ""
                 Dim text As String = ""
                 Dim sb = New StringBuilder
 
@@ -243,13 +238,9 @@ Partial Class _Default
     End Sub
 
     Sub SearchNotApproveDocument(ByVal inventoryId As Integer)
-        Dim strPurchaseSearchNumber As String = ""
         Dim AlertDocument As List(Of GroupOfAlertDocumentFromOtherInventory_Data)
         AlertDocument = objInv.ListAlertNotApproveDocument(inventoryId)
         Dim i As Integer = 1
-        Dim txtBGColor As String = ""
-        Dim strLink As String = ""
-        Dim strBGColor As String = ""
         Dim sb = New StringBuilder
         If AlertDocument.Count > 0 Then
             For i = 0 To AlertDocument.Count - 1
@@ -324,13 +315,9 @@ Partial Class _Default
         NotApprove.InnerHtml = sb.ToString
     End Sub
     Sub SearchNotRecievePODocument(ByVal inventoryId As Integer)
-        Dim strPurchaseSearchNumber As String = ""
         Dim AlertDocument As List(Of GroupOfAlertDocumentFromOtherInventory_Data)
         AlertDocument = objInv.ListAlertNotReceivePODocument(inventoryId)
         Dim i As Integer = 1
-        Dim txtBGColor As String = ""
-        Dim strLink As String = ""
-        Dim strBGColor As String = ""
         Dim sb = New StringBuilder
         If AlertDocument.Count > 0 Then
             For i = 0 To AlertDocument.Count - 1
@@ -382,13 +369,9 @@ Partial Class _Default
         PODocument.InnerHtml = sb.ToString
     End Sub
     Sub SearchDocumentFromOtherInventory(ByVal inventoryId As Integer)
-        Dim strPurchaseSearchNumber As String = ""
         Dim AlertDocument As List(Of GroupOfAlertDocumentFromOtherInventory_Data)
         AlertDocument = objInv.ListAlertDocumentFromOtherInventory(inventoryId)
         Dim i As Integer = 0
-        Dim txtBGColor As String = ""
-        Dim strLink As String = ""
-        Dim strBGColor As String = ""
         Dim sb = New StringBuilder
         If AlertDocument.Count > 0 Then
             For i = 0 To AlertDocument.Count - 1
